@@ -30,6 +30,8 @@ Namespace DevExpress.XtraGrid
         Public ReadOnly Property ViewCollection As New List(Of BaseView)
 
         Public Sub New()
+            ' Its own binding context, so that it binds while its tab page is hidden too.
+            Grid.BindingContext = New BindingContext()
             Controls.Add(Grid)
         End Sub
 
@@ -144,41 +146,62 @@ End Namespace
 
 Namespace DevExpress.XtraGrid.Columns
     Public Class OptionsColumn
-        Private ReadOnly m_column As DataGridViewColumn
+        Private ReadOnly m_column As GridColumn
+        Private m_allowEdit As Boolean = True
+        Private m_allowSize As Boolean = True
         Public Property FixedWidth As Boolean
 
-        Friend Sub New(column As DataGridViewColumn)
+        Friend Sub New(column As GridColumn)
             m_column = column
         End Sub
 
         Public Property AllowEdit As Boolean
             Get
-                Return Not m_column.ReadOnly
+                Return m_allowEdit
             End Get
             Set(value As Boolean)
-                m_column.ReadOnly = Not value
+                m_allowEdit = value
+                m_column.Apply()
             End Set
         End Property
 
         Public Property AllowSize As Boolean
             Get
-                Return m_column.Resizable <> DataGridViewTriState.False
+                Return m_allowSize
             End Get
             Set(value As Boolean)
-                m_column.Resizable = If(value, DataGridViewTriState.True, DataGridViewTriState.False)
+                m_allowSize = value
+                m_column.Apply()
             End Set
         End Property
     End Class
 
-    ''' <summary>One bound column of the DataGridView; it lives in the column's Tag.</summary>
+    ''' <summary>
+    ''' The settings of the grid column with this field name; they are applied again whenever binding
+    ''' creates the column anew.
+    ''' </summary>
     Public Class GridColumn
-        Private ReadOnly m_column As DataGridViewColumn
+        Private ReadOnly m_grid As DataGridView
+        Private ReadOnly m_fieldName As String
         Private m_columnEdit As RepositoryItem
+        Private m_visible As Boolean = True
+        Private m_width As Integer = -1
         Public ReadOnly Property OptionsColumn As OptionsColumn
 
-        Friend Sub New(column As DataGridViewColumn)
-            m_column = column
-            OptionsColumn = New OptionsColumn(column)
+        Friend Sub New(grid As DataGridView, fieldName As String)
+            m_grid = grid
+            m_fieldName = fieldName
+            OptionsColumn = New OptionsColumn(Me)
+        End Sub
+
+        Friend Sub Apply()
+            Dim column = m_grid.Columns(m_fieldName)
+            If column Is Nothing Then Return
+            column.Visible = m_visible
+            If m_width >= 0 Then column.Width = m_width
+            column.ReadOnly = Not OptionsColumn.AllowEdit
+            column.Resizable = If(OptionsColumn.AllowSize, DataGridViewTriState.True, DataGridViewTriState.False)
+            m_grid.InvalidateColumn(column.Index)
         End Sub
 
         Public Property ColumnEdit As RepositoryItem
@@ -187,30 +210,33 @@ Namespace DevExpress.XtraGrid.Columns
             End Get
             Set(value As RepositoryItem)
                 m_columnEdit = value
-                m_column.DataGridView?.InvalidateColumn(m_column.Index)
+                Apply()
             End Set
         End Property
 
         Public Property Visible As Boolean
             Get
-                Return m_column.Visible
+                Return m_visible
             End Get
             Set(value As Boolean)
-                m_column.Visible = value
+                m_visible = value
+                Apply()
             End Set
         End Property
 
         Public Property Width As Integer
             Get
-                Return m_column.Width
+                Return m_grid.Columns(m_fieldName).Width
             End Get
             Set(value As Integer)
-                m_column.Width = value
+                m_width = value
+                Apply()
             End Set
         End Property
 
         Public Sub BestFit()
-            m_column.DataGridView.AutoResizeColumn(m_column.Index, DataGridViewAutoSizeColumnMode.AllCells)
+            m_grid.AutoResizeColumn(m_grid.Columns(m_fieldName).Index, DataGridViewAutoSizeColumnMode.AllCells)
+            m_width = m_grid.Columns(m_fieldName).Width
         End Sub
     End Class
 End Namespace
@@ -296,6 +322,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Public Class GridView
         Inherits BaseView
         Private m_gridControl As GridControl
+        Private ReadOnly m_columns As New Dictionary(Of String, Columns.GridColumn)
         Public ReadOnly Property Appearance As New GridViewAppearances
         Public Property BorderStyle As BorderStyles
         Public ReadOnly Property OptionsBehavior As New GridOptionsBehavior With {.View = Me}
@@ -315,6 +342,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 AddHandler value.Grid.CellBeginEdit, AddressOf Grid_CellBeginEdit
                 AddHandler value.Grid.EditingControlShowing, AddressOf Grid_EditingControlShowing
                 AddHandler value.Grid.DataError, Sub(sender, e) e.ThrowException = False
+                AddHandler value.Grid.ColumnAdded, Sub(sender, e) ColumnAt(e.Column.Index).Apply()
                 ApplyOptions()
             End Set
         End Property
@@ -327,14 +355,13 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Public ReadOnly Property Columns(fieldName As String) As Columns.GridColumn
             Get
-                Return ColumnAt(Grid.Columns(fieldName).Index)
+                If Not m_columns.ContainsKey(fieldName) Then m_columns(fieldName) = New Columns.GridColumn(Grid, fieldName)
+                Return m_columns(fieldName)
             End Get
         End Property
 
         Private Function ColumnAt(index As Integer) As Columns.GridColumn
-            Dim column = Grid.Columns(index)
-            If column.Tag Is Nothing Then column.Tag = New Columns.GridColumn(column)
-            Return column.Tag
+            Return Columns(Grid.Columns(index).Name)
         End Function
 
         Public ReadOnly Property FocusedRowHandle As Integer
@@ -391,39 +418,31 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End If
             Dim selected = (e.State And DataGridViewElementStates.Selected) <> 0
             TextRenderer.DrawText(e.Graphics, DisplayText(e.ColumnIndex, e.Value), e.CellStyle.Font, bounds,
-                If(selected, e.CellStyle.SelectionForeColor, e.CellStyle.ForeColor), TextFormatFlags.VerticalCenter Or TextFormatFlags.Left)
+                If(selected, e.CellStyle.SelectionForeColor, e.CellStyle.ForeColor), TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis)
             e.Handled = True
         End Sub
 
         ''' <summary>
-        ''' Raises ShowingEditor; where the handler's ColumnEdit asks for another kind of cell, the cell is
-        ''' replaced and its editing starts again.
+        ''' Raises ShowingEditor; where the column's ColumnEdit is then a combo box, the cell is edited
+        ''' through a list of its Items instead of the text editor.
         ''' </summary>
         Private Sub Grid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs)
             Dim args As New CancelEventArgs
             RaiseEvent ShowingEditor(Me, args)
-            If args.Cancel Then
-                e.Cancel = True
-                Return
-            End If
             Dim combo = TryCast(ColumnAt(e.ColumnIndex).ColumnEdit, RepositoryItemComboBox)
+            e.Cancel = args.Cancel OrElse combo IsNot Nothing
+            If args.Cancel OrElse combo Is Nothing Then Return
             Dim cell = Grid(e.ColumnIndex, e.RowIndex)
-            Dim comboCell = TryCast(cell, DataGridViewComboBoxCell)
-            If combo Is Nothing AndAlso comboCell Is Nothing Then Return
-            If combo IsNot Nothing AndAlso comboCell IsNot Nothing AndAlso comboCell.Tag Is combo Then Return
-            Dim newCell As DataGridViewCell = New DataGridViewTextBoxCell
-            If combo IsNot Nothing Then
-                comboCell = New DataGridViewComboBoxCell With {.Tag = combo, .FlatStyle = FlatStyle.Flat}
-                comboCell.Items.AddRange(combo.Items.ToArray())
-                If cell.Value IsNot Nothing AndAlso Not comboCell.Items.Contains(cell.Value) Then comboCell.Items.Add(cell.Value)
-                newCell = comboCell
-            End If
-            e.Cancel = True
-            Grid.BeginInvoke(Sub()
-                                 Grid(e.ColumnIndex, e.RowIndex) = newCell
-                                 Grid.CurrentCell = newCell
-                                 Grid.BeginEdit(True)
-                             End Sub)
+            Dim picker As New ComboBox With {.Bounds = Grid.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False),
+                .DropDownStyle = If(combo.TextEditStyle = TextEditStyles.DisableTextEditor, ComboBoxStyle.DropDownList, ComboBoxStyle.DropDown)}
+            picker.Items.AddRange(combo.Items.ToArray())
+            picker.SelectedItem = cell.Value
+            Dim commit As EventHandler = Sub() cell.Value = picker.Text
+            AddHandler picker.SelectedIndexChanged, commit
+            AddHandler picker.TextChanged, commit
+            AddHandler picker.Leave, Sub() Grid.Controls.Remove(picker)
+            Grid.Controls.Add(picker)
+            picker.Focus()
         End Sub
 
         Private Sub Grid_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs)
