@@ -4,7 +4,8 @@ Imports System.Net
 Imports System.Text
 
 ''' <summary>
-''' Posts to the LINE Notify endpoint. Every overload builds a form body and sends it through
+''' Posts to the LINE Notify endpoint that the calling program's appSettings key LineNotifyUrl names,
+''' by default https://notify-api.line.me/api/notify. Every overload builds a form body and sends it through
 ''' PostDataTo_LineWebAPI with the token in a Bearer header. No overload uses the returned text.
 ''' Dispose releases nothing because the class holds no resources.
 ''' </summary>
@@ -12,6 +13,9 @@ Public Class LineNotify
     Implements IDisposable
     ' To detect redundant calls
     Private disposedValue As Boolean = False
+    ' Read once, before any message is encoded: under Mono, System.Web's first encoding can swap the
+    ' configuration system and hide the program's appSettings.
+    Private Shared ReadOnly LineNotifyUrl As String = If(System.Configuration.ConfigurationManager.AppSettings("LineNotifyUrl"), "https://notify-api.line.me/api/notify")
 
     ''' <summary>
     ''' ส่งข้อความ (ไม่มี Emoji)
@@ -254,7 +258,7 @@ Public Class LineNotify
             ' This and the next setting apply to every request in the process, not just this one.
             System.Net.ServicePointManager.Expect100Continue = False
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Ssl3 Or System.Net.SecurityProtocolType.Tls Or System.Net.SecurityProtocolType.Tls11 Or System.Net.SecurityProtocolType.Tls12
-            Dim request As HttpWebRequest = WebRequest.Create("https://notify-api.line.me/api/notify")
+            Dim request As HttpWebRequest = WebRequest.Create(LineNotifyUrl)
             With request
                 .Method = "POST"
                 .Headers.Add("Authorization", "Bearer " & Token)
