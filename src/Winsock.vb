@@ -91,8 +91,8 @@ Public Class Winsock
             iRx = socketData.thisSocket.EndReceive(asyn)
             Dim chars(iRx) As Char
             Dim d As Decoder = System.Text.Encoding.UTF8.GetDecoder()
-            d.GetChars(socketData.dataBuffer, 0, iRx, chars, 0)
-            strReceiveData = New [String](chars)
+            Dim charLen As Integer = d.GetChars(socketData.dataBuffer, 0, iRx, chars, 0)
+            strReceiveData = New [String](chars, 0, charLen)
             strSenderIP = CType(socketData.thisSocket.RemoteEndPoint, IPEndPoint).Address.ToString()
             ' There is no DoWork handler, so the work completes at once. Text that arrives while
             ' the worker is busy only overwrites the stored fields.
