@@ -341,7 +341,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 AddHandler value.Grid.CellPainting, AddressOf Grid_CellPainting
                 AddHandler value.Grid.CellBeginEdit, AddressOf Grid_CellBeginEdit
                 AddHandler value.Grid.EditingControlShowing, AddressOf Grid_EditingControlShowing
-                AddHandler value.Grid.DataError, Sub(sender, e) e.ThrowException = False
                 AddHandler value.Grid.ColumnAdded, Sub(sender, e) ColumnAt(e.Column.Index).Apply()
                 ApplyOptions()
             End Set
