@@ -99,7 +99,7 @@ Friend Class frmShowLog
                     ' added before a failure stay in the table.
                     AddEventLog(m_PathEventLog & "\" & strFileName)
                 Catch ex As Exception
-                    Dim strMsg As String = "Unrecognized event log file format ' " & m_PathEventLog & strFileName & "' "
+                    Dim strMsg As String = "Unrecognized event log file format ' " & m_PathEventLog & "\" & strFileName & "' "
                     ShowMessageBox(strMsg, "Warning", IconInformation.Critical, MessageButtons.OK, True, False)
                 End Try
 

@@ -54,7 +54,7 @@ Public Class EventViewerTests
                  Sub() Find(Of Button)("btnShow").PerformClick(),
                  Sub() AnswerMessageBox(DialogResult.OK),
                  Sub() rows = Shown())
-        Assert.StartsWith("Unrecognized event log file format", Assert.Single(MessageBoxes))
+        Assert.Equal("Unrecognized event log file format ' " & m_folder & "\20240102.pcr' ", Assert.Single(MessageBoxes))
         Assert.Equal({"Completed|Sale ขาย|POS|cashier", "Warning|Low paper|Printer|cashier"}, rows)
     End Sub
 
