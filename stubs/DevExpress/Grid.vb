@@ -393,13 +393,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
         ''' <summary>A cell's text as its column's ColumnEdit shows it.</summary>
         Friend Overrides Function DisplayText(columnIndex As Integer, value As Object) As String
             Dim edit = ColumnAt(columnIndex).ColumnEdit
-            Dim imageCombo = TryCast(edit, RepositoryItemImageComboBox)
-            Dim item = imageCombo?.Items.FirstOrDefault(Function(i) Equals(i.Value, value))
+            Dim item = ImageComboItem(edit, value)
             If item IsNot Nothing Then Return item.Description
             Dim text = Convert.ToString(value)
             Dim textEdit = TryCast(edit, RepositoryItemTextEdit)
             If textEdit IsNot Nothing AndAlso textEdit.PasswordChar <> ChrW(0) Then Return New String(textEdit.PasswordChar, text.Length)
             Return text
+        End Function
+
+        ''' <summary>The item of an image combo box ColumnEdit whose Value is the cell's value.</summary>
+        Private Shared Function ImageComboItem(edit As RepositoryItem, value As Object) As ImageComboBoxItem
+            Return TryCast(edit, RepositoryItemImageComboBox)?.Items.FirstOrDefault(Function(i) Equals(i.Value, value))
         End Function
 
         Private Sub Grid_CellPainting(sender As Object, e As DataGridViewCellPaintingEventArgs)
@@ -408,9 +412,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
             If Not (TypeOf edit Is RepositoryItemImageComboBox OrElse TypeOf edit Is RepositoryItemTextEdit) Then Return
             e.Paint(e.ClipBounds, e.PaintParts And Not DataGridViewPaintParts.ContentForeground)
             Dim bounds = e.CellBounds
-            Dim imageCombo = TryCast(edit, RepositoryItemImageComboBox)
-            Dim item = imageCombo?.Items.FirstOrDefault(Function(i) Equals(i.Value, e.Value))
-            Dim images = TryCast(imageCombo?.SmallImages, ImageList)
+            Dim item = ImageComboItem(edit, e.Value)
+            Dim images = TryCast(TryCast(edit, RepositoryItemImageComboBox)?.SmallImages, ImageList)
             If item IsNot Nothing AndAlso images IsNot Nothing AndAlso item.ImageIndex < images.Images.Count Then
                 e.Graphics.DrawImage(images.Images(item.ImageIndex), bounds.Left + 2, bounds.Top + (bounds.Height - images.ImageSize.Height) \ 2)
                 bounds = New Rectangle(bounds.Left + images.ImageSize.Width + 4, bounds.Top, bounds.Width - images.ImageSize.Width - 4, bounds.Height)
