@@ -27,11 +27,15 @@ Public Module Utilities
 
     ''' <summary>
     ''' เข้ารหัสข้อความ ผลลัพธ์เป็น Base64 จึงไม่มี Tab, CR หรือ LF
+    ''' The output always ends in "=", since the settings dialog keeps a secret ending in "=" as
+    ''' already encrypted: Base64 without padding (a ciphertext length divisible by 3) gets one "="
+    ''' more, which RmDeCrypt drops.
     ''' </summary>
     Public Function RmEnCrypt(ByVal Text As String) As String
         Using rijndael As RijndaelManaged = CreateRijndael(), encryptor As ICryptoTransform = rijndael.CreateEncryptor()
             Dim data As Byte() = Encoding.UTF8.GetBytes(Text)
-            Return Convert.ToBase64String(encryptor.TransformFinalBlock(data, 0, data.Length))
+            Dim ret As String = Convert.ToBase64String(encryptor.TransformFinalBlock(data, 0, data.Length))
+            Return If(ret.EndsWith("="), ret, ret & "=")
         End Using
     End Function
 
@@ -40,7 +44,8 @@ Public Module Utilities
     ''' </summary>
     Public Function RmDeCrypt(ByVal Text As String) As String
         Using rijndael As RijndaelManaged = CreateRijndael(), decryptor As ICryptoTransform = rijndael.CreateDecryptor()
-            Dim data As Byte() = Convert.FromBase64String(Text)
+            Text = Text.Trim()
+            Dim data As Byte() = Convert.FromBase64String(If(Text.Length Mod 4 = 1, Text.Remove(Text.Length - 1), Text))
             Return Encoding.UTF8.GetString(decryptor.TransformFinalBlock(data, 0, data.Length))
         End Using
     End Function

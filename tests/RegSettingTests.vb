@@ -8,7 +8,7 @@ Public Class RegSettingTests
             key.SetValue("Printer", "EPSON")
             key.SetValue("createdate", "2020-01-01")
             key.SetValue("Skin", "Bezier | Dark")
-            key.SetValue("Password", RmEnCrypt("old"))
+            key.SetValue("Password", RmEnCrypt("AbCdEfGhIjKlMnOpQrStUvWxYz0123456789abcdefg"))
             key.SetValue("Hidden", "h")
         End Using
     End Sub
