@@ -144,7 +144,7 @@ Public Class LogManager
         Dim ret As DataTable
         Dim arrLine() As String
         Dim arrField() As String
-        Dim i As Int16
+        Dim i As Integer
         '=Set Table for bind to Gridview..=
         If Not (strLogFile.Substring(strLogFile.Length - 4, 4) = ".pcr") Then
             strLogFile = strLogFile & ".pcr"

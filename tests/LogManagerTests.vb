@@ -25,6 +25,16 @@ Public Class LogManagerTests
     End Sub
 
     <Fact>
+    Public Sub GetEventLog_reads_a_day_of_more_than_32767_records()
+        Using logManager As New LogManager(m_folder)
+            logManager.WriteLog(LogManager.LogLevel.Warning, "Low paper", "Printer", "admin")
+        End Using
+        Dim day = Path.Combine(m_folder, GetNowYYYYMMDD() & ".pcr")
+        File.WriteAllText(day, String.Concat(Enumerable.Repeat(File.ReadAllText(day), 32768)))
+        Assert.Equal(32768, Today().Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub GetEventLog_of_a_missing_day_is_Nothing()
         Using logManager As New LogManager(m_folder)
             Assert.Null(logManager.GetEventLog(m_folder & "\19990101"))
