@@ -112,9 +112,7 @@ Friend Class frmShowLog
         Dim strLogText As String = My.Computer.FileSystem.ReadAllText(LogPathFileName)
         Dim aryLines As String() = strLogText.Split(vbCr)
 
-        ' The Short counter limits a file to 32,768 lines. A larger file makes CShort throw
-        ' OverflowException, which the caller reports as an unrecognized format.
-        For intLine As Short = 0 To CShort(aryLines.Length - 1)
+        For intLine As Integer = 0 To aryLines.Length - 1
             Dim Outputs As String() = aryLines(intLine).Split(vbTab)
             ' Blank lines are skipped, including the empty piece after a trailing CR. Any other
             ' line needs at least 6 tab-separated fields, or the indexing throws.

@@ -59,6 +59,20 @@ Public Class EventViewerTests
     End Sub
 
     <Fact>
+    Public Sub Show_loads_a_day_of_more_than_32768_lines()
+        WriteDays()
+        Dim day = Path.Combine(m_folder, GetNowYYYYMMDD() & ".pcr")
+        File.WriteAllText(day, String.Concat(Enumerable.Repeat(File.ReadAllText(day), 16384)))
+        Dim count As Integer
+        RunModal(Sub() Call New LogManager(m_folder).ShowEventViewer(),
+                 Sub() Find(Of Button)("btnSelect").PerformClick(),
+                 Sub() Find(Of Button)("btnShow").PerformClick(),
+                 Sub() count = CType(Find(Of DevExpress.XtraGrid.GridControl)("GridControl1").DataSource, DataTable).Rows.Count)
+        Assert.Empty(MessageBoxes)
+        Assert.Equal(32768, count)
+    End Sub
+
+    <Fact>
     Public Sub Delete_removes_the_checked_days_logs_it_and_reads_the_list_again()
         WriteDays("20240101")
         Dim days As List(Of String) = Nothing
