@@ -12,6 +12,8 @@ Public Class Winsock
     Private strReceiveData As String = ""
     Private strSenderIP As String = ""
     Private ServerSocket As Socket
+    ' Held from the moment a message is stored in the fields above until the worker has read it.
+    Private ReceiveLock As New Threading.SemaphoreSlim(1)
     Private WithEvents wrkBackground As New System.ComponentModel.BackgroundWorker
 
     Public Event ReceiveData(ByVal senderIP As String, ByVal message As String)
@@ -71,12 +73,22 @@ Public Class Winsock
     ''' lang nghe khi co client ket noi den
     ''' </summary>
     Private Sub OnClientConnect(ByVal asyn As IAsyncResult)
+        Dim ClientSocket As Socket = Nothing
         Try
-            Dim ClientSocket As Socket = ServerSocket.EndAccept(asyn)
+            ClientSocket = ServerSocket.EndAccept(asyn)
             Dim CallbackFunction As New AsyncCallback(AddressOf OnDataReceived)
             Dim m_SocPacket As New SocketPacket(ClientSocket)
             ClientSocket.BeginReceive(m_SocPacket.dataBuffer, 0, m_SocPacket.dataBuffer.Length, SocketFlags.None, CallbackFunction, m_SocPacket)
         Catch ex As Exception
+            ' A failed accept means StartListen closed this socket. A sender whose receive cannot
+            ' start is dropped, and the listener takes the next one.
+            If ClientSocket IsNot Nothing Then
+                ClientSocket.Close()
+                Try
+                    ServerSocket.BeginAccept(AddressOf OnClientConnect, ServerSocket)
+                Catch
+                End Try
+            End If
         End Try
 
     End Sub
@@ -92,25 +104,33 @@ Public Class Winsock
             Dim chars(iRx) As Char
             Dim d As Decoder = System.Text.Encoding.UTF8.GetDecoder()
             Dim charLen As Integer = d.GetChars(socketData.dataBuffer, 0, iRx, chars, 0)
+            Dim senderIP As String = CType(socketData.thisSocket.RemoteEndPoint, IPEndPoint).Address.ToString()
+            ' There is no DoWork handler, so the work completes at once. A message waits here
+            ' until the worker has read the one before it, so none is lost or overwritten.
+            ReceiveLock.Wait()
             strReceiveData = New [String](chars, 0, charLen)
-            strSenderIP = CType(socketData.thisSocket.RemoteEndPoint, IPEndPoint).Address.ToString()
-            ' There is no DoWork handler, so the work completes at once. Text that arrives while
-            ' the worker is busy only overwrites the stored fields.
+            strSenderIP = senderIP
             If Not wrkBackground.IsBusy Then
                 wrkBackground.RunWorkerAsync()
             End If
-            ' Only one receive of up to 1024 bytes is read per connection. The listener is then
-            ' rebuilt for the next sender, and longer text is cut off.
-            ServerSocket.Close()
-            StartListen(ServerPort)
+            ' Only one receive of up to 1024 bytes is read per connection, so longer text is cut
+            ' off. The listener then takes the next sender, which may already wait in its queue.
+            ServerSocket.BeginAccept(AddressOf OnClientConnect, ServerSocket)
         Catch ex As Net.Sockets.SocketException
-            ' Winsock 10054 is a connection reset by the peer. It is ignored.
-            If ex.ErrorCode = 10054 Then
-            Else
-                Throw ex
+            ' Winsock 10054 is a connection reset by the peer. Where the reset comes before the
+            ' receive, reading the sender's address gives 10057 instead. Either way the listener
+            ' takes the next sender.
+            If ex.ErrorCode = 10054 OrElse ex.ErrorCode = 10057 Then
+                Try
+                    ServerSocket.BeginAccept(AddressOf OnClientConnect, ServerSocket)
+                Catch
+                End Try
             End If
         Catch ex As Exception
-            Throw ex
+            ' Any other error, such as a closed listener, is dropped: thrown on this thread-pool
+            ' thread, it would end the process.
+        Finally
+            socketData.thisSocket.Close()
         End Try
     End Sub
 
@@ -122,8 +142,10 @@ Public Class Winsock
         ' message that itself contains it splits into more than two parts and is not reported. The
         ' reported IP comes from the socket, not from the text.
         Dim arrData() As String = Regex.Split(strReceiveData, "_/\\_")
+        Dim senderIP As String = strSenderIP
+        ReceiveLock.Release()
         If arrData.Length = 2 Then
-            RaiseEvent ReceiveData(strSenderIP, arrData(1))
+            RaiseEvent ReceiveData(senderIP, arrData(1))
         End If
     End Sub
 
@@ -165,6 +187,8 @@ Public Class Winsock
             networkStream.Write(sendBytes, 0, sendBytes.Length)
         Catch ex As Exception
             Throw ex
+        Finally
+            tcpClient.Close()
         End Try
     End Sub
 

@@ -9,6 +9,11 @@ Public Class WinsockTests
         Using listener As New Winsock, sender As New Winsock
             AddHandler listener.ReceiveData, Sub(senderIP, message) received.Add(senderIP & " " & message)
             listener.StartListen(Port)
+            ' A sender that resets its connection must not stop the listener.
+            Using reset As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                reset.LingerState = New Net.Sockets.LingerOption(True, 0)
+            End Using
+            Threading.Thread.Sleep(500)
             Dim messages = {"hello", "สวัสดีครับ ขอบคุณ"}
             For Each message In messages
                 sender.SendData("127.0.0.1", Port, message)
@@ -16,6 +21,14 @@ Public Class WinsockTests
                 Assert.True(received.TryTake(line, 10000), "nothing arrived")
                 Assert.Equal("127.0.0.1 " & message, line)
             Next
+            ' A sender queued behind one that is still connected keeps its message.
+            Using idle As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                Threading.Thread.Sleep(500)
+                sender.SendData("127.0.0.1", Port, "queued")
+            End Using
+            Dim queued As String = Nothing
+            Assert.True(received.TryTake(queued, 10000), "nothing arrived")
+            Assert.Equal("127.0.0.1 queued", queued)
         End Using
     End Sub
 
