@@ -118,8 +118,8 @@ Public Class LineNotify
 
             Dim str_HeadImgFile As String = vbNewLine & "--x------LineNotify------x" & vbNewLine
             ' Only the name part of the path is sent, never its folders.
-            str_HeadImgFile &= "Content-Disposition: form-data; name=""imageFile""; filename=" & Filename & vbNewLine
-            str_HeadImgFile &= "Content-Type: image/jpng" & vbNewLine & vbNewLine
+            str_HeadImgFile &= "Content-Disposition: form-data; name=""imageFile""; filename=""" & Filename & """" & vbNewLine
+            str_HeadImgFile &= "Content-Type: image/" & If(Filename.ToLower().EndsWith(".png"), "png", "jpeg") & vbNewLine & vbNewLine
 
             Dim str_End As String = vbNewLine & "--x------LineNotify------x--" & vbNewLine
             '=========================
@@ -190,8 +190,8 @@ Public Class LineNotify
             str_HeadStkId &= "Content-Disposition: form-data; name=""stickerId""" & vbNewLine & vbNewLine
             '========================
             Dim str_HeadImgFile As String = vbNewLine & "--x------LineNotify------x" & vbNewLine
-            str_HeadImgFile &= "Content-Disposition: form-data; name=""imageFile""; filename=" & Filename & vbNewLine
-            str_HeadImgFile &= "Content-Type: image/jpng" & vbNewLine & vbNewLine
+            str_HeadImgFile &= "Content-Disposition: form-data; name=""imageFile""; filename=""" & Filename & """" & vbNewLine
+            str_HeadImgFile &= "Content-Type: image/" & If(Filename.ToLower().EndsWith(".png"), "png", "jpeg") & vbNewLine & vbNewLine
             '========================
             Dim str_End As String = vbNewLine & "--x------LineNotify------x--" & vbNewLine
             '=========================
@@ -271,12 +271,15 @@ Public Class LineNotify
                 .Credentials = CredentialCache.DefaultCredentials
                 Dim reqStream As IO.Stream = .GetRequestStream()
                 reqStream.Write(Data, 0, Data.Length)
+                reqStream.Close()
             End With
             ' GetResponse throws WebException for a non-success status, such as a rejected token,
             ' so failures reach the caller as exceptions rather than as returned text.
             Dim res As HttpWebResponse = request.GetResponse()
             Dim objSR As System.IO.StreamReader = New System.IO.StreamReader(res.GetResponseStream)
             ret = objSR.ReadToEnd
+            objSR.Close()
+            res.Close()
         Catch ex As Exception
             ' Only the message is kept, so callers of every overload see a plain Exception, never
             ' WebException or IOException.
