@@ -190,9 +190,11 @@ Friend Class frmRegSetting
 
     Private Sub btnSaveClose_Click(sender As Object, e As EventArgs) Handles btnSaveClose.Click
         Try
-            ' If the key is missing, OpenSubKey returns Nothing and this line throws before
+            ' If the key is missing, OpenSubKey returns Nothing and GetValueNames throws before
             ' anything is written. The catch below then shows the warning.
-            Dim keyValuePairs As String() = My.Computer.Registry.CurrentUser.OpenSubKey(m_strRegKey).GetValueNames()
+            Dim regKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(m_strRegKey)
+            Dim keyValuePairs As String() = regKey.GetValueNames()
+            regKey.Close()
 
             ' Save Normal Entry
             For Each RegisterEntry In ListOfRegisterEntryWithOutPassword
