@@ -23,8 +23,8 @@ Partial Class frmShowLog
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmShowLog))
         Me.RibbonControl = New DevExpress.XtraBars.Ribbon.RibbonControl()
         Me.btnDelete = New DevExpress.XtraBars.BarButtonItem()
-        Me.btnCollapse = New DevExpress.XtraBars.BarButtonItem()
         Me.btnExpand = New DevExpress.XtraBars.BarButtonItem()
+        Me.btnCollapse = New DevExpress.XtraBars.BarButtonItem()
         Me.mnuFilterPanel = New DevExpress.XtraBars.BarButtonItem()
         Me.mnuFilterRow = New DevExpress.XtraBars.BarButtonItem()
         Me.btnClose = New DevExpress.XtraBars.BarButtonItem()
@@ -71,7 +71,7 @@ Partial Class frmShowLog
         '
         '
         Me.RibbonControl.ExpandCollapseItem.Id = 0
-        Me.RibbonControl.Items.AddRange(New DevExpress.XtraBars.BarItem() {Me.RibbonControl.ExpandCollapseItem, Me.RibbonControl.SearchEditItem, Me.btnDelete, Me.btnCollapse, Me.btnExpand, Me.mnuFilterPanel, Me.mnuFilterRow, Me.btnClose, Me.btnShowCallMerg, Me.mnuExport, Me.mnuExportExcel, Me.mnuExportHTML, Me.mnuExportPDF, Me.mnuExportText})
+        Me.RibbonControl.Items.AddRange(New DevExpress.XtraBars.BarItem() {Me.RibbonControl.ExpandCollapseItem, Me.RibbonControl.SearchEditItem, Me.btnDelete, Me.btnExpand, Me.btnCollapse, Me.mnuFilterPanel, Me.mnuFilterRow, Me.btnClose, Me.btnShowCallMerg, Me.mnuExport, Me.mnuExportExcel, Me.mnuExportHTML, Me.mnuExportPDF, Me.mnuExportText})
         Me.RibbonControl.Location = New System.Drawing.Point(0, 0)
         Me.RibbonControl.MaxItemId = 14
         Me.RibbonControl.Name = "RibbonControl"
@@ -89,21 +89,21 @@ Partial Class frmShowLog
         Me.btnDelete.ImageOptions.SvgImage = CType(resources.GetObject("btnDelete.ImageOptions.SvgImage"), DevExpress.Utils.Svg.SvgImage)
         Me.btnDelete.Name = "btnDelete"
         '
-        'btnCollapse
-        '
-        Me.btnCollapse.Caption = "Expand All Group"
-        Me.btnCollapse.Id = 2
-        Me.btnCollapse.ImageOptions.SvgImage = CType(resources.GetObject("btnCollapse.ImageOptions.SvgImage"), DevExpress.Utils.Svg.SvgImage)
-        Me.btnCollapse.Name = "btnCollapse"
-        Me.btnCollapse.RibbonStyle = DevExpress.XtraBars.Ribbon.RibbonItemStyles.SmallWithText
-        '
         'btnExpand
         '
-        Me.btnExpand.Caption = "Collapse All Group"
-        Me.btnExpand.Id = 3
+        Me.btnExpand.Caption = "Expand All Group"
+        Me.btnExpand.Id = 2
         Me.btnExpand.ImageOptions.SvgImage = CType(resources.GetObject("btnExpand.ImageOptions.SvgImage"), DevExpress.Utils.Svg.SvgImage)
         Me.btnExpand.Name = "btnExpand"
         Me.btnExpand.RibbonStyle = DevExpress.XtraBars.Ribbon.RibbonItemStyles.SmallWithText
+        '
+        'btnCollapse
+        '
+        Me.btnCollapse.Caption = "Collapse All Group"
+        Me.btnCollapse.Id = 3
+        Me.btnCollapse.ImageOptions.SvgImage = CType(resources.GetObject("btnCollapse.ImageOptions.SvgImage"), DevExpress.Utils.Svg.SvgImage)
+        Me.btnCollapse.Name = "btnCollapse"
+        Me.btnCollapse.RibbonStyle = DevExpress.XtraBars.Ribbon.RibbonItemStyles.SmallWithText
         '
         'mnuFilterPanel
         '
@@ -196,8 +196,8 @@ Partial Class frmShowLog
         Me.RibbonPageGroup2.CaptionButtonVisible = DevExpress.Utils.DefaultBoolean.[False]
         Me.RibbonPageGroup2.ItemLinks.Add(Me.btnShowCallMerg)
         Me.RibbonPageGroup2.ItemLinks.Add(Me.mnuExport, True)
-        Me.RibbonPageGroup2.ItemLinks.Add(Me.btnCollapse)
         Me.RibbonPageGroup2.ItemLinks.Add(Me.btnExpand)
+        Me.RibbonPageGroup2.ItemLinks.Add(Me.btnCollapse)
         Me.RibbonPageGroup2.Name = "RibbonPageGroup2"
         Me.RibbonPageGroup2.Text = "View"
         '
@@ -370,8 +370,8 @@ Partial Class frmShowLog
     Friend WithEvents RibbonPageGroup1 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
     Friend WithEvents RibbonStatusBar As DevExpress.XtraBars.Ribbon.RibbonStatusBar
     Friend WithEvents btnDelete As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents btnCollapse As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents btnExpand As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents btnCollapse As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents mnuFilterPanel As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents mnuFilterRow As DevExpress.XtraBars.BarButtonItem
     Friend WithEvents btnClose As DevExpress.XtraBars.BarButtonItem

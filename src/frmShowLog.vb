@@ -275,16 +275,10 @@ Friend Class frmShowLog
             GridView1.OptionsView.ShowVerticalLines = DevExpress.Utils.DefaultBoolean.True
         End If
     End Sub
-    ''' <summary>
-    ''' This button's caption is "Collapse All Group", so it collapses groups despite its name.
-    ''' </summary>
-    Private Sub btnExpand_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnExpand.ItemClick
+    Private Sub btnCollapse_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnCollapse.ItemClick
         GridView1.CollapseAllGroups()
     End Sub
-    ''' <summary>
-    ''' This button's caption is "Expand All Group", so it expands groups despite its name.
-    ''' </summary>
-    Private Sub btnCollapse_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnCollapse.ItemClick
+    Private Sub btnExpand_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnExpand.ItemClick
         GridView1.ExpandAllGroups()
     End Sub
     Private Sub btnClose_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnClose.ItemClick
