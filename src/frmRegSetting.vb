@@ -103,9 +103,9 @@ Friend Class frmRegSetting
         For Each RegisterEntry As RegisterEntry In ListOfRegisterEntry
             ' The createdate entry is always excluded. When the skin tab is shown, the Skin entry
             ' leaves the grid and becomes the preselected list item instead.
-            If Not RegisterEntry.Name.ToString.ToLower = "createdate" Then
+            If Not RegisterEntry.Name.ToLower = "createdate" Then
                 If m_showSkin Then
-                    If Not RegisterEntry.Name.ToString.ToLower = "skin" Then
+                    If Not RegisterEntry.Name.ToLower = "skin" Then
                         Me.ListOfRegisterEntry.Add(RegisterEntry)
                     Else
                         m_strSelectSkin = RegisterEntry.Value
@@ -193,7 +193,7 @@ Friend Class frmRegSetting
             ' If the key is missing, OpenSubKey returns Nothing and GetValueNames throws before
             ' anything is written. The catch below then shows the warning.
             Dim regKey As RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(m_strRegKey)
-            Dim keyValuePairs As String() = regKey.GetValueNames()
+            Dim valueNames As String() = regKey.GetValueNames()
             regKey.Close()
 
             ' Save Normal Entry
@@ -209,7 +209,7 @@ Friend Class frmRegSetting
             If ColumnsSecure.Length > 0 Then
                 For Each RegisterEntry In ListOfRegisterEntryOnlyPassword
                     If RegisterEntry.Type = RegistryValueKind.[String] Then
-                        Dim strPassword = RegisterEntry.Value.ToString.Trim
+                        Dim strPassword = RegisterEntry.Value.Trim
                         ' Values of at least three characters that end in "=" are not written at
                         ' all, so the registry keeps its old value. Every other secret string is
                         ' trimmed, then encrypted with RmEnCrypt before it is saved.
