@@ -117,10 +117,9 @@ Public Class Winsock
             ' off. The listener then takes the next sender, which may already wait in its queue.
             ServerSocket.BeginAccept(AddressOf OnClientConnect, ServerSocket)
         Catch ex As Net.Sockets.SocketException
-            ' Winsock 10054 is a connection reset by the peer. Where the reset comes before the
-            ' receive, reading the sender's address gives 10057 instead. Either way the listener
-            ' takes the next sender.
-            If ex.ErrorCode = 10054 OrElse ex.ErrorCode = 10057 Then
+            ' Where the peer resets the connection before the receive, reading the sender's
+            ' address gives NotConnected instead. Either way the listener takes the next sender.
+            If ex.SocketErrorCode = SocketError.ConnectionReset OrElse ex.SocketErrorCode = SocketError.NotConnected Then
                 Try
                     ServerSocket.BeginAccept(AddressOf OnClientConnect, ServerSocket)
                 Catch
