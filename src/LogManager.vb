@@ -80,17 +80,17 @@ Public Class LogManager
 
 
         '======== Remove Line End ===========
-        Category = Category.Replace(Chr(13) & Chr(10), " ")
+        Category = Category.Replace(vbCrLf, " ")
         ' CRLF ends a record and tab separates fields, so both are flattened to spaces before
         ' encryption. None of the three strings may be Nothing.
-        Category = Category.Replace(Chr(9), " ")
-        Description = Description.Replace(Chr(13) & Chr(10), " ")
-        Description = Description.Replace(Chr(9), " ")
-        User = User.Replace(Chr(13) & Chr(10), " ")
-        User = User.Replace(Chr(9), " ")
+        Category = Category.Replace(vbTab, " ")
+        Description = Description.Replace(vbCrLf, " ")
+        Description = Description.Replace(vbTab, " ")
+        User = User.Replace(vbCrLf, " ")
+        User = User.Replace(vbTab, " ")
         '=================================
-        strLog = RmEnCrypt(StringLogLevel(Level) & ",") & Chr(9) & RmEnCrypt(strDt & ",") & Chr(9) & RmEnCrypt(strTm & ",") & _
-                 Chr(9) & RmEnCrypt(Description & ",") & Chr(9) & RmEnCrypt(Category & ",") & Chr(9) & RmEnCrypt(User) & Chr(13) & Chr(10)
+        strLog = RmEnCrypt(StringLogLevel(Level) & ",") & vbTab & RmEnCrypt(strDt & ",") & vbTab & RmEnCrypt(strTm & ",") & _
+                 vbTab & RmEnCrypt(Description & ",") & vbTab & RmEnCrypt(Category & ",") & vbTab & RmEnCrypt(User) & vbCrLf
         ' Each record is six tab-separated encrypted fields ending in CRLF. The first five carry a
         ' trailing comma inside the encryption, which GetLogValue strips on read. User has no
         ' comma and is read with RmDeCrypt alone.
@@ -126,7 +126,7 @@ Public Class LogManager
             ' the caller.
             strLogFile = strLogPath & "\" & GetNowYYYYMMDD() & "_LogError.pcr"
             Dim msgErr As String
-            msgErr = Date.Now.ToShortDateString() & Chr(9) & Date.Now.ToLongTimeString() & Chr(9) & ex.Message & Chr(13) & Chr(10)
+            msgErr = Date.Now.ToShortDateString() & vbTab & Date.Now.ToLongTimeString() & vbTab & ex.Message & vbCrLf
             My.Computer.FileSystem.WriteAllText(strLogFile, msgErr, True)
         End Try
 
@@ -165,12 +165,12 @@ Public Class LogManager
             End With
         End If
         '=============================================
-        arrLine = My.Computer.FileSystem.ReadAllText(strLogFile).Split(Chr(13))
+        arrLine = My.Computer.FileSystem.ReadAllText(strLogFile).Split(vbCr)
         ' Split is on CR alone, so every record after the first starts with LF, and the text after
         ' the final CRLF is a lone LF. Trim turns that into an empty first field, so it is
         ' skipped.
         For i = 0 To arrLine.Length - 1
-            arrField = arrLine(i).Split(Chr(9))
+            arrField = arrLine(i).Split(vbTab)
             ' A non-blank line with fewer than six tab-separated fields throws here.
             If arrField(0).Trim().Length > 0 Then
                 ' มี Log
