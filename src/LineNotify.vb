@@ -32,8 +32,7 @@ Public Class LineNotify
             ' UrlEncode keeps &, = and Thai text inside the message value, so the form body splits
             ' only where this code puts an &.
             Dim str_DataMessage As String = String.Format("message={0}", EncodeUtf8Value)
-            Dim Data As String = str_DataMessage
-            Dim postBytes As Byte() = Encoding.UTF8.GetBytes(Data)
+            Dim postBytes As Byte() = Encoding.UTF8.GetBytes(str_DataMessage)
             '============================
             Dim StatusResult As String = PostDataTo_LineWebAPI(Token, "application/x-www-form-urlencoded", postBytes)
             '============================
